@@ -1,0 +1,34 @@
+Imports System.IO.Ports
+Imports System.Reflection
+Imports System.IO
+
+Public Class ExSerialPort
+    Inherits System.IO.Ports.SerialPort
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Dim field As FieldInfo = GetType(SerialPort).GetField("internalSerialStream", BindingFlags.Instance Or BindingFlags.NonPublic)
+        ' if disposing equals false, the internalSerialStream field
+        ' might be disposed before SerialPort itself has finished to dispose.
+        ' Look at System.IO.Ports.SerialPort.Dispose(bool disposing) in .net,
+        ' it does call Stream.Close() and not call Stream.Dispose
+        ' while disposing = false !
+        Dim fieldValue As Stream = DirectCast(field.GetValue(Me), Stream)
+        If disposing = False AndAlso (fieldValue IsNot Nothing) Then
+            ' if the SerialPort is not disposed by a .Dispose() call
+            ' but by the Finalizer (not by user code) ..
+            ' --> let's check if the SerialPort internal Stream is
+            ' correctely cleaned up
+            Try
+                ' Invoke Stream.Dispose()
+                fieldValue.Dispose()
+            Catch ex As Exception
+                Console.WriteLine(ex.Message)
+            End Try
+            GC.Collect()
+            ' If no exception happen, this mean:
+            ' -> the Stream is now correctely cleaned up
+        End If
+        ' Invoke Implementation
+        MyBase.Dispose(disposing)
+    End Sub
+End Class
