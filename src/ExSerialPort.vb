@@ -5,6 +5,19 @@ Imports System.IO
 Public Class ExSerialPort
     Inherits System.IO.Ports.SerialPort
 
+    ' Mono's SerialPort throws NotImplementedException when ReceivedBytesThreshold is set. The
+    ' program uses it only as the reply length that it waits for, and no DataReceived handler
+    ' reads it, so it is kept here.
+    Private myThreshold As Integer = 1
+    Public Shadows Property ReceivedBytesThreshold() As Integer
+        Get
+            Return myThreshold
+        End Get
+        Set(ByVal value As Integer)
+            myThreshold = value
+        End Set
+    End Property
+
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Dim field As FieldInfo = GetType(SerialPort).GetField("internalSerialStream", BindingFlags.Instance Or BindingFlags.NonPublic)
         ' if disposing equals false, the internalSerialStream field
@@ -12,7 +25,8 @@ Public Class ExSerialPort
         ' Look at System.IO.Ports.SerialPort.Dispose(bool disposing) in .net,
         ' it does call Stream.Close() and not call Stream.Dispose
         ' while disposing = false !
-        Dim fieldValue As Stream = DirectCast(field.GetValue(Me), Stream)
+        ' Mono's SerialPort has no such field: there is then no stream to check here.
+        Dim fieldValue As Stream = If(field Is Nothing, Nothing, DirectCast(field.GetValue(Me), Stream))
         If disposing = False AndAlso (fieldValue IsNot Nothing) Then
             ' if the SerialPort is not disposed by a .Dispose() call
             ' but by the Finalizer (not by user code) ..
