@@ -3,7 +3,7 @@
 # serial given (default 123456789), then the program with the modem lines' stand-in preloaded.
 set -e
 cd "$(dirname "$0")"
-bash build.sh > /dev/null
+bash build.sh
 mono stubs/tool/bin/Release/net48/SE5000Tool.exe /dev/ttyUSB0 "$@" &
 trap "kill $!" EXIT
 sleep 1

@@ -8,15 +8,7 @@ Public Class ExSerialPort
     ' Mono's SerialPort throws NotImplementedException when ReceivedBytesThreshold is set. The
     ' program uses it only as the reply length that it waits for, and no DataReceived handler
     ' reads it, so it is kept here.
-    Private myThreshold As Integer = 1
-    Public Shadows Property ReceivedBytesThreshold() As Integer
-        Get
-            Return myThreshold
-        End Get
-        Set(ByVal value As Integer)
-            myThreshold = value
-        End Set
-    End Property
+    Public Shadows Property ReceivedBytesThreshold() As Integer = 1
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Dim field As FieldInfo = GetType(SerialPort).GetField("internalSerialStream", BindingFlags.Instance Or BindingFlags.NonPublic)
