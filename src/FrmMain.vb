@@ -283,8 +283,10 @@ Friend Class FrmMain
                 'Send com signals
                 SendRequest(SerialNo, ConfigID, VehAdr, strMake, strModel, strYear)
             Catch ex As Exception
-                ' Any exception that escapes SendRequest, such as a port that fails to open or a
-                ' VehADR above 255, ends up here and shows the not-complete state.
+                ' Any exception that escapes SendRequest, such as a port that fails to open, a tool
+                ' that does not reply or a VehADR above 255, ends up here: the port is closed again
+                ' and the not-complete state shown.
+                If myComms.ExSerialPort IsNot Nothing Then myComms.ExSerialPort.Close()
                 Lab_WrongTacho.Hide()
                 Lab_NoTool.Hide()
                 Lab_NoVehYear.Hide()
@@ -313,6 +315,7 @@ Friend Class FrmMain
                         While dr.Read()
                             'If the TachoSerialNo exists then update its details accordingly
                             If dr("TachoSerialNo") = SerialNo Then
+                                dr.Close()
                                 cmd = New OleDb.OleDbCommand("UPDATE SerialList SET ConfigID = ? , VehicleMake = ? , VehicleModel = ? , VehicleYear = ? WHERE TachoSerialNo = ? ;", cn)
                                 cmd.Parameters.AddWithValue("@ConfigID", ConfigID)
                                 cmd.Parameters.AddWithValue("@VehicleMake", strMake)
@@ -321,8 +324,10 @@ Friend Class FrmMain
                                 cmd.Parameters.AddWithValue("@TachoSerialNo", SerialNo)
                                 cmd.ExecuteNonQuery()
                                 found = True
+                                Exit While
                             End If
                         End While
+                        dr.Close()
 
                         'Else if the TachoSerialNo does not exist, enter it into the DB
                         If Not found Then
@@ -363,6 +368,8 @@ Friend Class FrmMain
                 dr.Close()
 
             Catch ex As Exception
+                dr.Close()
+                cn.Close()
                 MsgBox(ex.Message)
             End Try
         End If
@@ -399,9 +406,9 @@ Friend Class FrmMain
             dr.Close()
 
         Catch ex As Exception
-            ' A database error is only reported; the serial exchange still runs with whatever
-            ' ConfigID and VehADR hold.
+            ' A database error is reported and passed on, so nothing is sent to the tool.
             MsgBox(ex.Message)
+            Throw
         End Try
 
         'Set up message flags and temp values for messages
@@ -430,12 +437,16 @@ Friend Class FrmMain
         TachoPort.Write(StartCommSend, 0, StartCommSend.Length)
         'Make sure read buffer is longer than the threshold by 1
         MessageRx = New Byte(TachoPort.ReceivedBytesThreshold) {}
-        ' Busy-waits on the UI thread until BytesToRead equals the threshold exactly, which is 6
-        ' bytes for the start reply.
+        ' Busy-waits on the UI thread until BytesToRead reaches the threshold, which is 6 bytes for
+        ' the start reply. A tool that gives fewer within 5 seconds ends the exchange with a
+        ' TimeoutException.
         Dim receiveBufferRxdFlag = False
+        Dim replyDue As Date = Now.AddSeconds(5)
         While Not receiveBufferRxdFlag
-            If TachoPort.BytesToRead.Equals(TachoPort.ReceivedBytesThreshold) Then
+            If TachoPort.BytesToRead >= TachoPort.ReceivedBytesThreshold Then
                 receiveBufferRxdFlag = True
+            ElseIf Now > replyDue Then
+                Throw New TimeoutException("The tool did not reply")
             End If
         End While
         ' VB array bounds are upper indices, so New Byte(6) holds 7 bytes, of which 6 are filled
@@ -510,9 +521,12 @@ Friend Class FrmMain
         messageGood = False
         'Check that buffer contains the required number of bytes 
         receiveBufferRxdFlag = False
+        replyDue = Now.AddSeconds(5)
         While Not receiveBufferRxdFlag
-            If TachoPort.BytesToRead.Equals(TachoPort.ReceivedBytesThreshold) Then
+            If TachoPort.BytesToRead >= TachoPort.ReceivedBytesThreshold Then
                 receiveBufferRxdFlag = True
+            ElseIf Now > replyDue Then
+                Throw New TimeoutException("The tool did not reply")
             End If
         End While
         'Set the return message length
@@ -551,10 +565,13 @@ Friend Class FrmMain
 
         'Check that buffer contains the required number of bytes 
         receiveBufferRxdFlag = False
+        replyDue = Now.AddSeconds(5)
 
         While Not receiveBufferRxdFlag
-            If TachoPort.BytesToRead.Equals(TachoPort.ReceivedBytesThreshold) Then
+            If TachoPort.BytesToRead >= TachoPort.ReceivedBytesThreshold Then
                 receiveBufferRxdFlag = True
+            ElseIf Now > replyDue Then
+                Throw New TimeoutException("The tool did not reply")
             End If
         End While
         TachoPort.Read(MessageRx, 0, TachoPort.ReceivedBytesThreshold)
@@ -729,6 +746,8 @@ Friend Class FrmMain
                     Lab_VehModel.Text = ""
                     Lab_VehYear.Text = ""
                     Lab_NoSerFound.Show()
+                    dr.Close()
+                    cn.Close()
                     Exit Sub
                 End If
 

@@ -66,8 +66,10 @@ Public Class clsComm
                     Dim receivedBuff(serialPorts(index).ReceivedBytesThreshold) As Byte
                     Dim receivedFlag As Boolean = False
                     exitFlag = False
+                    RemoveHandler myTimer.Tick, AddressOf TimerEventProcessor
                     AddHandler myTimer.Tick, AddressOf TimerEventProcessor
 
+                    myTimer.Stop()
                     myTimer.Interval = 1000
                     myTimer.Enabled = True
 
@@ -75,7 +77,7 @@ Public Class clsComm
                         Threading.Thread.Sleep(1)
                         System.Windows.Forms.Application.DoEvents()
 
-                        If serialPorts(index).BytesToRead.Equals(serialPorts(index).ReceivedBytesThreshold) Then
+                        If serialPorts(index).BytesToRead >= serialPorts(index).ReceivedBytesThreshold Then
                             receivedFlag = True
                         End If
                     End While
@@ -96,6 +98,7 @@ Public Class clsComm
                                         Exit For
 
                                     Else
+                                        serialPorts(index).Dispose()
                                         Continue For
                                     End If
                                 ElseIf receivedBuff(3) = &HFF Then
@@ -107,12 +110,15 @@ Public Class clsComm
                                         Exit For
 
                                     Else
+                                        serialPorts(index).Dispose()
                                         Continue For
                                     End If
                                 Else
+                                    serialPorts(index).Dispose()
                                     Continue For
                                 End If
                             Else
+                                serialPorts(index).Dispose()
                                 Continue For
                             End If
 
@@ -123,6 +129,7 @@ Public Class clsComm
 
 
                     Else
+                        serialPorts(index).Dispose()
                         Continue For
 
                     End If

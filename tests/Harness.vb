@@ -89,6 +89,24 @@ Friend Class Tool
         Return Received()
     End Function
 
+    ''' <summary>
+    ''' Sends the stand-in a signal: STOP keeps it from answering, CONT lets it go on.
+    ''' </summary>
+    Friend Sub Signal(ByVal name As String)
+        Diagnostics.Process.Start("kill", "-" & name & " " & process.Id).WaitForExit()
+    End Sub
+
+    Private Declare Function readlink Lib "libc" (ByVal path As String, ByVal buffer As Byte(), ByVal size As IntPtr) As IntPtr
+
+    ''' <summary>
+    ''' Whether this process holds the stand-in's pseudo-terminal open, named in its first line.
+    ''' </summary>
+    Friend Function HeldOpen() As Boolean
+        Dim pts As String = lines(0).Split("("c, ")"c)(1)
+        Dim target(255) As Byte
+        Return Directory.GetFiles("/proc/self/fd").Any(Function(fd) Text.Encoding.ASCII.GetString(target, 0, Math.Max(0, readlink(fd, target, New IntPtr(target.Length)).ToInt32())) = pts)
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not process.HasExited Then process.Kill()
         process.WaitForExit()

@@ -50,7 +50,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Public Sub ConfigureAsksForWhatIsNotChosenAndSendsNothing()
+    Public Sub ConfigureSendsNothingWhenAChoiceIsMissingOrTheVehicleCannotBeLookedUp()
         FreshDatabase()
         Using tool As New Tool("123456789"), frm As FrmMain = OpenMain()
             Dim frames As Integer = tool.Received(2).Count
@@ -63,8 +63,47 @@ Public Class ToolTests
             frm.Butt_Config.PerformClick()
             Assert.True(frm.Lab_NoVehYear.Visible)
             Assert.False(frm.Lab_ConfigProg.Visible)
+
+            ' All chosen, but the database is gone: the lookup fails, and each message box that it
+            ' brings up is closed here.
+            frm.Combo_VehicleYear.SelectedItem = "2015"
+            IO.File.Delete(DbPath)
+            Dim timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick, Sub()
+                                       For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot frm).ToList()
+                                           box.Close()
+                                       Next
+                                   End Sub
+            timer.Start()
+            frm.Butt_Config.PerformClick()
+            timer.Dispose()
+            Assert.True(frm.Lab_ConfigNotComp.Visible AndAlso frm.ImgNo.Visible)
+            Assert.False(frm.Lab_ConfigComp.Visible OrElse frm.ImgYes.Visible)
+
             Threading.Thread.Sleep(500)
             Assert.Equal(frames, tool.Received().Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ASilentToolIsGivenUpAndItsPortLetGo()
+        FreshDatabase()
+        Using tool As New Tool("123456789"), frm As FrmMain = Choose(OpenMain(), "DAF", "XF", "2015")
+            ' Silent at Configure: not complete, and once it answers again Configure works.
+            tool.Signal("STOP")
+            frm.Butt_Config.PerformClick()
+            Assert.True(frm.Lab_ConfigNotComp.Visible AndAlso frm.ImgNo.Visible)
+            tool.Signal("CONT")
+            tool.Received(3)
+            frm.Butt_Config.PerformClick()
+            Assert.True(frm.Lab_ConfigComp.Visible AndAlso frm.ImgYes.Visible)
+
+            ' Silent at the search: no tool, and its port is not held open.
+            tool.Signal("STOP")
+            Dim comms As New clsComm
+            comms.CommSearch()
+            Assert.Null(comms.ExSerialPort)
+            Assert.False(tool.HeldOpen())
         End Using
     End Sub
 
