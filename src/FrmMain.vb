@@ -327,10 +327,10 @@ Friend Class FrmMain
                                 Exit While
                             End If
                         End While
-                        dr.Close()
 
                         'Else if the TachoSerialNo does not exist, enter it into the DB
                         If Not found Then
+                            dr.Close()
                             ' Reached when rows exist but none matched; the parameters follow the
                             ' column list order.
                             cmd = New OleDb.OleDbCommand("INSERT INTO SerialList (TachoSerialNo, ConfigID, VehicleMake, VehicleModel, VehicleYear) VALUES (? , ? , ? , ? , ?) ;", cn)
