@@ -153,10 +153,10 @@ Public Class clsComm
         mySerialPort.Encoding = System.Text.Encoding.GetEncoding(28591)
 
         mySerialPort.PortName = portName
-        mySerialPort.BaudRate = CInt(115200)
-        mySerialPort.DataBits = CInt(8)
-        mySerialPort.Parity = CType(0, System.IO.Ports.Parity)
-        mySerialPort.StopBits = CType(1, System.IO.Ports.StopBits)
+        mySerialPort.BaudRate = 115200
+        mySerialPort.DataBits = 8
+        mySerialPort.Parity = Parity.None
+        mySerialPort.StopBits = StopBits.One
         mySerialPort.ReceivedBytesThreshold = 6
 
 
