@@ -775,12 +775,12 @@ Friend Class FrmMain
         System.Diagnostics.Process.Start("http://www.vendor.example")
     End Sub
     
-    Private Sub Butt_About_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butt_About.Click
+    Private Sub Butt_About_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butt_About.Click
         ' Shown modally, so the main form is blocked until the box closes.
         frmAboutBox.ShowDialog()
     End Sub
 
-    Private Sub Butt_Exit_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butt_Exit.Click
+    Private Sub Butt_Exit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butt_Exit.Click
         ' End follows Close to end the process at once, whatever other forms or threads are still
         ' running.
         Me.Close()

@@ -1,7 +1,7 @@
 Public Class frmAboutBox
     Inherits System.Windows.Forms.Form
 
-    Private Sub frmAboutTest_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAboutBox_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
         Me.AcceptButton = Butt_ok
         Me.Top = (System.Windows.Forms.Screen.PrimaryScreen.WorkingArea.Height - Me.Height) / 2
