@@ -593,23 +593,23 @@ Friend Class FrmMain
     Private Function checkRxData(ByRef SerialNo As Double, ByVal ConfigID As Double, ByVal length As Byte, ByRef message As Byte()) As Boolean
         'Check the CheckSum of the received message and if correct, then decode the message contents
         Dim checkSum As Byte
-        Dim temp As Integer
+        Dim sum As Integer
         Dim ConfigRx As Integer
-        Dim CheckSumRx As Byte
+        Dim LastSummed As Byte
         Dim Counter As Byte
-        Dim checkT As Boolean = False
-        CheckSumRx = length - 2
-        temp = 0
+        Dim messageGood As Boolean = False
+        LastSummed = length - 2
+        sum = 0
 
         ' For length 17 the loop sums bytes 0 to 15; after Next, Counter is 16, the index of the
         ' checksum byte compared below.
-        For Counter = 0 To CheckSumRx
-            temp = temp + message(Counter)
+        For Counter = 0 To LastSummed
+            sum = sum + message(Counter)
         Next Counter
 
         ' Masking with &HFF before Convert.ToByte keeps the value within 0-255, so the conversion
         ' cannot overflow.
-        checkSum = Convert.ToByte(temp And &HFF)
+        checkSum = Convert.ToByte(sum And &HFF)
 
         'Verify check sum is correct for received message (the check sum byte follows the summed bytes)
         If checkSum = message(Counter) Then
@@ -632,7 +632,7 @@ Friend Class FrmMain
                         SerialNo = SerialNo + (message(13) - 48) * 100
                         SerialNo = SerialNo + (message(14) - 48) * 10
                         SerialNo = SerialNo + (message(15) - 48)
-                        checkT = True
+                        messageGood = True
                     End If
                 ElseIf message(2) = &H7F Then
                     'If negative response is flagged as negative
@@ -647,12 +647,12 @@ Friend Class FrmMain
                     SerialNo = SerialNo + (message(13) - 48) * 100
                     SerialNo = SerialNo + (message(14) - 48) * 10
                     SerialNo = SerialNo + (message(15) - 48)
-                    checkT = False
+                    messageGood = False
                 End If
             End If
         End If
 
-        Return checkT
+        Return messageGood
     End Function
 
     ''' <summary>
