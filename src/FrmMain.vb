@@ -99,9 +99,7 @@ Friend Class FrmMain
     End Sub
 
     Private Sub VersionLab()
-        Dim version As String
-        version = "Blah"
-        Lab_VersNo.Text = version
+        Lab_VersNo.Text = "Blah"
     End Sub
 
     ''' <summary>
