@@ -410,11 +410,10 @@ Friend Class FrmMain
         End Try
 
         'Set up message flags and temp values for messages
-        Dim SysData As System.IO.Ports.SerialData = Nothing
         Dim MessageGen As Byte()
         Dim MessageRx As Byte()
         Dim LengthGen As Integer
-        Dim DateStamp, MonthStamp, YearStamp As String
+        Dim DayStamp, MonthStamp, YearStamp As String
         Dim DateString As String
         Dim messageGood As Boolean = False
 
@@ -462,15 +461,15 @@ Friend Class FrmMain
         End If
 
         'Current date stamp
-        DateStamp = Now.Day
+        DayStamp = Now.Day
         MonthStamp = Now.Month
         YearStamp = Now.Year
 
         ' Pads day and month to two digits so DateString always has the fixed dd/MM/yyyy layout:
         ' day at positions 0-1, month at 3-4 and year at 6-9. Day 5, for example, becomes "05".
-        If DateStamp < 10 Then DateStamp = "0" & DateStamp
+        If DayStamp < 10 Then DayStamp = "0" & DayStamp
         If MonthStamp < 10 Then MonthStamp = "0" & MonthStamp
-        DateString = DateStamp & "/" & MonthStamp & "/" & YearStamp
+        DateString = DayStamp & "/" & MonthStamp & "/" & YearStamp
 
         ' ****************************************************************************************************
         ' Send Configuration Write message and display response
